@@ -78,6 +78,9 @@ Public Class FormMain
         ' Runs after a transaction is begun but before the key check, so the key dialog appears
         ' with the transaction already open.
         If Foundation.HaveSetup(Conn, trans) Then
+            Me.Close()
+            Application.Exit()
+            Return
         End If
         If UpdateRockey(False) = False Then
             Me.Close()
