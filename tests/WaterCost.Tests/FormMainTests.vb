@@ -1,0 +1,13 @@
+Imports WaterCost.UpdateFoundation
+
+Public Class FormMainTests
+    <Fact>
+    Public Sub StartShowsTheRationSetToInstall()
+        Using form As New FormMain()
+            form.Show()
+            Assert.Equal("示例软件：" & constval.FoundationName, form.Text)
+            Assert.Equal("安装：" & constval.FoundationName, form.Controls("LabelRationName").Text)
+            Assert.NotNull(form.Icon)
+        End Using
+    End Sub
+End Class
