@@ -1,5 +1,8 @@
 Imports WaterCost.UpdateFoundation
 
+' Windows Forms under Mono is not thread-safe: the tests that show forms must not run side by side.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
 Public Class FormMainTests
     <Fact>
     Public Sub StartShowsTheRationSetToInstall()
