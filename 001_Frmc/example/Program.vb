@@ -11,6 +11,6 @@ Module Program
         Console.WriteLine("GetUserId: {0}, UserId: {1}", found, userId)
 
         Dim dlg As New Frmc.GetSerialDlg(userId, FoundationID, FoundationID)
-        Console.WriteLine(dlg.ShowDialog())
+        Console.WriteLine(dlg.ShowDialog().ToString())
     End Sub
 End Module
