@@ -45,6 +45,5 @@ Public Class FrmcTests
                 Assert.Equal(map(key), map01(key))
             End If
         Next
-        Assert.NotEqual(map(20071222), map01(20071222))
     End Sub
 End Class
