@@ -10,7 +10,8 @@ Module Program
         Dim found As Boolean = Frmc.UpdateRockey.GetUserId(userId)
         Console.WriteLine("GetUserId: {0}, UserId: {1}", found, userId)
 
-        Dim dlg As New Frmc.GetSerialDlg(userId, FoundationID, FoundationID)
-        Console.WriteLine(dlg.ShowDialog().ToString())
+        Using dlg As New Frmc.GetSerialDlg(userId, FoundationID, FoundationID)
+            Console.WriteLine(dlg.ShowDialog().ToString())
+        End Using
     End Sub
 End Module
