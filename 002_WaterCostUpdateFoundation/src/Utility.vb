@@ -17,10 +17,12 @@ Public Class Utility
     ''' <returns></returns>
     ''' <remarks></remarks>
     Public Shared Function WriteFile(ByVal key As String, ByVal fileName As String) As Boolean
+        Dim streamSource As IO.Stream = Nothing
+        Dim streamDist As IO.FileStream = Nothing
         Try
             Dim readByte As Integer
-            Dim streamSource As IO.Stream = Resource.GetStream("WaterCost.UpdateFoundation." + key)
-            Dim streamDist As IO.FileStream = IO.File.Create(fileName)
+            streamSource = Resource.GetStream("WaterCost.UpdateFoundation." + key)
+            streamDist = IO.File.Create(fileName)
             readByte = streamSource.ReadByte()
             ' ReadByte returns -1 at end of stream.
             While Not readByte = -1
@@ -38,6 +40,8 @@ Public Class Utility
             Return (f.Exists AndAlso f.Length > 0)
 
         Catch ex As Exception
+            If streamDist IsNot Nothing Then streamDist.Close()
+            If streamSource IsNot Nothing Then streamSource.Close()
             Return False
         End Try
     End Function
@@ -61,8 +65,10 @@ Public Class Utility
 
                 If table.Columns(i).DataType Is Type.GetType("System.Boolean") Then
                     sColFormat += "{" + i.ToString + ":I}"
-                ElseIf table.Columns(i).DataType Is Type.GetType("System.String") Then
+                ElseIf table.Columns(i).DataType Is Type.GetType("System.String") OrElse table.Columns(i).DataType Is Type.GetType("System.Guid") Then
                     sColFormat += "'{" + i.ToString + ":S}'"
+                ElseIf table.Columns(i).DataType Is Type.GetType("System.DateTime") Then
+                    sColFormat += "'{" + i.ToString + ":s}'"
                 Else
                     sColFormat += "{" + i.ToString + "}"
                 End If
@@ -71,8 +77,10 @@ Public Class Utility
 
                 If table.Columns(i).DataType Is Type.GetType("System.Boolean") Then
                     sColFormat += ", {" + i.ToString + ":I}"
-                ElseIf table.Columns(i).DataType Is Type.GetType("System.String") Then
+                ElseIf table.Columns(i).DataType Is Type.GetType("System.String") OrElse table.Columns(i).DataType Is Type.GetType("System.Guid") Then
                     sColFormat += ", '{" + i.ToString + ":S}'"
+                ElseIf table.Columns(i).DataType Is Type.GetType("System.DateTime") Then
+                    sColFormat += ", '{" + i.ToString + ":s}'"
                 Else
                     sColFormat += ", {" + i.ToString + "}"
                 End If
@@ -100,13 +108,16 @@ Public Class Utility
             If table.Columns(i).ColumnName = "Spell" Then
                 ' Spell is not set from its own value. It is computed in SQL from the Name
                 ' column's placeholder, so the table must have a column named "Name".
-                s += ", Spell=DBO.FUN_GETSPELL('{" + table.Columns("Name").Ordinal.ToString + StringSpec(table.Columns("Name")) + "}')"
+                s += If(b, "", ", ") + "Spell=DBO.FUN_GETSPELL('{" + table.Columns("Name").Ordinal.ToString + StringSpec(table.Columns("Name")) + "}')"
+                b = False
             ElseIf i = keyCol Then
             ElseIf b Then
                 If table.Columns(i).DataType Is Type.GetType("System.Boolean") Then
                     s += "[" + table.Columns(i).ColumnName + "]={" + i.ToString + ":I}"
-                ElseIf table.Columns(i).DataType Is Type.GetType("System.String") Then
+                ElseIf table.Columns(i).DataType Is Type.GetType("System.String") OrElse table.Columns(i).DataType Is Type.GetType("System.Guid") Then
                     s += "[" + table.Columns(i).ColumnName + "]='{" + i.ToString + ":S}'"
+                ElseIf table.Columns(i).DataType Is Type.GetType("System.DateTime") Then
+                    s += "[" + table.Columns(i).ColumnName + "]='{" + i.ToString + ":s}'"
                 Else
                     s += "[" + table.Columns(i).ColumnName + "]={" + i.ToString + "}"
                 End If
@@ -114,8 +125,10 @@ Public Class Utility
             Else
                 If table.Columns(i).DataType Is Type.GetType("System.Boolean") Then
                     s += ", [" + table.Columns(i).ColumnName + "]={" + i.ToString + ":I}"
-                ElseIf table.Columns(i).DataType Is Type.GetType("System.String") Then
+                ElseIf table.Columns(i).DataType Is Type.GetType("System.String") OrElse table.Columns(i).DataType Is Type.GetType("System.Guid") Then
                     s += ", [" + table.Columns(i).ColumnName + "]='{" + i.ToString + ":S}'"
+                ElseIf table.Columns(i).DataType Is Type.GetType("System.DateTime") Then
+                    s += ", [" + table.Columns(i).ColumnName + "]='{" + i.ToString + ":s}'"
                 Else
                     s += ", [" + table.Columns(i).ColumnName + "]={" + i.ToString + "}"
                 End If
@@ -154,7 +167,7 @@ Public Class FormatBool
             Return String.Format("{0}", arg)
         End If
 
-        Dim formatString As String
+        Dim formatString As String = theformat
         Dim i As Integer
 
         i = theformat.Length
@@ -173,7 +186,7 @@ Public Class FormatBool
                 Return formattableArg.ToString(formatString, provider)
             End If
         ElseIf arg Is Nothing Then
-            Return arg.ToString()
+            Return ""
         End If
 
         ' For "I", True gives "1" and False gives "0".
