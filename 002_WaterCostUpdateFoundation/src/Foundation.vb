@@ -72,6 +72,7 @@ Public Class Foundation
             If SetupPerCalFormula() = False Then Exit Function
             If SetupSemi() = False Then Exit Function
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -273,6 +274,7 @@ Public Class Foundation
 
         Catch ex As Exception
             MessageBox.Show("取费模板安装失败！", "定额安装", MessageBoxButtons.OK, MessageBoxIcon.Warning, MessageBoxDefaultButton.Button1)
+            Return False
         End Try
         Return True
     End Function
@@ -388,6 +390,7 @@ Public Class Foundation
                 FormMain.StepIn(1)
             Next
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -507,6 +510,7 @@ Public Class Foundation
                 Next
             Next
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -526,6 +530,7 @@ Public Class Foundation
                 FormMain.StepIn(1)
             Next
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -573,6 +578,7 @@ Public Class Foundation
                 Next
             Next
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -593,6 +599,7 @@ Public Class Foundation
                 FormMain.StepIn(1)
             Next
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -651,6 +658,7 @@ Public Class Foundation
                 FormMain.StepIn(1)
             Next
         Catch ex As Exception
+            Return False
         End Try
         Return True
     End Function
@@ -672,6 +680,7 @@ Public Class Foundation
             insertFormat = Utility.GetInsertFormatStr(table)
             Return table
         Catch ex As Exception
+            Throw
         End Try
     End Function
 
