@@ -95,6 +95,8 @@ Public Class Material
                             If Not m.InsertNewCode(t.Rows.Item(index)) Then
                                 Return False
                             End If
+                            t.Rows.Item(index).Delete()
+                            t.AcceptChanges()
                         End If
                     Case DialogResult.Abort    '不安装
                         If d.CheckBox1.Checked Then
@@ -117,6 +119,8 @@ Public Class Material
                             If Not m.ReplaceCode(t.Rows.Item(index)) Then
                                 Return False
                             End If
+                            t.Rows.Item(index).Delete()
+                            t.AcceptChanges()
                         End If
                 End Select
                 FormMain.StepIn(1)
