@@ -71,21 +71,10 @@ Public Class FormMain
         c = New ConstVal()
 
         Conn = GetAccessFile()
+        FormMain.Conn = Conn
         connF = GetFoundationConn()
         If Not connF Is Nothing Then
             trans = connF.BeginTransaction()
-        End If
-        ' Runs after a transaction is begun but before the key check, so the key dialog appears
-        ' with the transaction already open.
-        If Foundation.HaveSetup(Conn, trans) Then
-            Me.Close()
-            Application.Exit()
-            Return
-        End If
-        If UpdateRockey(False) = False Then
-            Me.Close()
-            Application.Exit()
-            Return
         End If
 
         Me.Refresh()
@@ -105,12 +94,27 @@ Public Class FormMain
             PG.Increment(20)
         End If
         If (Conn Is Nothing) Then
+            ' Closing the connection rolls back the transaction begun on it.
+            connF.Close()
             Resource.ShowMessage("WAR_SETUP_FAILED", 3)
             Return
         Else
             PG.Increment(20)
         End If
-        FormMain.Conn = Conn
+        ' Runs after a transaction is begun but before the key check, so the key dialog appears
+        ' with the transaction already open.
+        If Foundation.HaveSetup(Conn, trans) Then
+            connF.Close()
+            Me.Close()
+            Application.Exit()
+            Return
+        End If
+        If UpdateRockey(False) = False Then
+            connF.Close()
+            Me.Close()
+            Application.Exit()
+            Return
+        End If
         ' Both connections are non-null past this point, because the early returns above leave
         ' before Try.
         Try
