@@ -28,9 +28,9 @@ Public Class DBConn
         Dim strCnn As String
         '判断数据库服务是否已启动，PC机端
         Try
-            ' The second argument is the machine name. Any failure to reach or start the service
-            ' is ignored, and the connection is still attempted.
-            Dim svc As New System.ServiceProcess.ServiceController("MSSQLSERVER", "WaterCostFoundation")
+            ' The service on this machine, the server "." that the connection below names. Any
+            ' failure to reach or start the service is ignored, and the connection is still attempted.
+            Dim svc As New System.ServiceProcess.ServiceController("MSSQLSERVER")
             If svc.Status <> ServiceProcess.ServiceControllerStatus.Running Then
                 svc.Start()
                 ' Start returns before the service is running. If startup takes longer than this

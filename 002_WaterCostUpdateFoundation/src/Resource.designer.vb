@@ -48,6 +48,7 @@ Friend NotInheritable Class Resource
         Get
             Dim s As String, ss As String()
             s = m_resourcemanger.GetString(key, Globalization.CultureInfo.CurrentCulture)
+            If s Is Nothing Then s = ""
             ss = s.Split(New Char() {separator})
             If ss Is Nothing Then
                 Dim bb(0) As String
