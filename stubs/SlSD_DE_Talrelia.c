@@ -1,6 +1,6 @@
 /*
  * Stand-in for the dongle driver SlSD_DE_Talrelia, which UpdateRockeyDll in
- * 001_Frmc/src/UpdateRockey.vb declares. It is not the real driver: it holds
+ * Frmc/src/UpdateRockey.vb declares. It is not the real driver: it holds
  * no dongle and always answers that none is present, so the licence check
  * stays in force. Build: gcc -shared -fPIC -o libSlSD_DE_Talrelia.so SlSD_DE_Talrelia.c
  */
