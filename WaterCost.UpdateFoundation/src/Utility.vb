@@ -167,10 +167,6 @@ Public Class FormatBool
             Return String.Format("{0}", arg)
         End If
 
-        Dim formatString As String = theformat
-        Dim i As Integer
-
-        i = theformat.Length
         ' Doubles single quotes so the value fits inside a '...' SQL literal. Nothing becomes an
         ' empty string.
         If theformat.StartsWith("S") Then
@@ -183,7 +179,7 @@ Public Class FormatBool
             Dim formattableArg As IFormattable
             formattableArg = TryCast(arg, IFormattable)
             If formattableArg IsNot Nothing Then
-                Return formattableArg.ToString(formatString, provider)
+                Return formattableArg.ToString(theformat, provider)
             End If
         ElseIf arg Is Nothing Then
             Return ""
