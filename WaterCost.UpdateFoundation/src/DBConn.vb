@@ -45,9 +45,9 @@ Public Class DBConn
         If sqlUser Is Nothing OrElse sqlUser.Length = 0 Then
             ' Timeout is the connect timeout in seconds: 36000 s = 10 hours. With pooling off,
             ' Close releases the physical connection.
-            strCnn = String.Format("Server={0}; Database={1}; Integrated Security=SSPI; Pooling=false; Timeout = 36000", ".", "WaterCostFoundation")
+            strCnn = String.Format("Server={0}; Database={1}; Integrated Security=SSPI; Pooling=false; Timeout = 36000", ".", Frmc.ConstVal.FoundationDBName)
         Else
-            strCnn = String.Format("Server={0}; Database={1}; User Id={2}; Password={3}; Pooling=false; Timeout = 36000", ".", "WaterCostFoundation", sqlUser, sqlPW)
+            strCnn = String.Format("Server={0}; Database={1}; User Id={2}; Password={3}; Pooling=false; Timeout = 36000", ".", Frmc.ConstVal.FoundationDBName, sqlUser, sqlPW)
 
         End If
         '   使用数据库连接

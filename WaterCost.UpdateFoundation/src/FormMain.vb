@@ -63,12 +63,10 @@ Public Class FormMain
     End Function
     Private Sub BeginsetupFoundation()
 
-        Dim c As ConstVal
         Dim Conn As OleDb.OleDbConnection
         Dim trans As SqlClient.SqlTransaction
         Dim connF As SqlClient.SqlConnection
         Dim Ret As Boolean
-        c = New ConstVal()
 
         Conn = GetAccessFile()
         FormMain.Conn = Conn
@@ -151,7 +149,7 @@ Public Class FormMain
         If Ret Then
             PG.Value = PG.Maximum
             PT.Text = "安装完成!"
-            Resource.ShowMessage("WAR_SETUP_OK", "[清单]水电建筑预算定额(2004)安装(2003)")
+            Resource.ShowMessage("WAR_SETUP_OK", constval.FoundationName)
             Application.Exit()
         Else
             Resource.ShowMessage("WAR_SETUP_FAILED", 4)
@@ -176,7 +174,7 @@ Public Class FormMain
         ' Tells FormMain_Closing that a temporary file may need deleting.
         HaveBegin = True
         Try
-            Conn = DBConn.GetAccessConn(filename, "")
+            Conn = DBConn.GetAccessConn(filename, Frmc.ConstVal.AccessPass)
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         End Try
@@ -222,10 +220,10 @@ Public Class FormMain
     Private Sub FormMain_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         PG = PBar
         PT = LabelPross
-        PG.Maximum = 140000
-        LabelRationName.Text = "安装：[清单]水电建筑预算定额(2004)安装(2003)"
-        Me.Text = "示例软件：[清单]水电建筑预算定额(2004)安装(2003)"
-        Label2.Text = "更新时间：2012-08-6"
+        PG.Maximum = Frmc.ConstVal.MaxProgress
+        LabelRationName.Text = "安装：" & constval.FoundationName
+        Me.Text = "示例软件：" & constval.FoundationName
+        Label2.Text = constval.strtime
     End Sub
 
     Private Sub FormMain_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
