@@ -179,7 +179,7 @@ Public Class Foundation
             Next
 
             '删除原有定额
-            SqlHelper.ExecuteNonQuery(_Tran, CommandType.Text, String.Format("delete FoundationRationDetail where  RationSort =" + _RationSort.ToString))
+            SqlHelper.ExecuteNonQuery(_Tran, CommandType.Text, "delete FoundationRationDetail where  RationSort =" + _RationSort.ToString)
 
             '定额明细
             For i = 0 To rationDetail.Rows.Count - 1
@@ -673,15 +673,11 @@ Public Class Foundation
     End Function
 
     Public Shared Function GetTable(ByVal tableName As String, ByRef insertFormat As String, Optional ByVal e As String = "") As DataTable
-        Try
-            Dim table As DataTable
-            table = SqlHelper.GetTable(_Conn, "SELECT * FROM " & tableName & " " & e)
-            table.TableName = tableName
-            insertFormat = Utility.GetInsertFormatStr(table)
-            Return table
-        Catch ex As Exception
-            Throw
-        End Try
+        Dim table As DataTable
+        table = SqlHelper.GetTable(_Conn, "SELECT * FROM " & tableName & " " & e)
+        table.TableName = tableName
+        insertFormat = Utility.GetInsertFormatStr(table)
+        Return table
     End Function
 
 End Class
